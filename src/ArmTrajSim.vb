@@ -593,12 +593,11 @@ Public Class ArmTrajSim
         ' The motor angle is reseeded from the arm angle through the 50:1 gear on each call.
         ' aarmsim is the state that carries over between ticks.
         thetaa = Ng * aarmsim
-        Dim time As Single = accumtime
         Dim alpha, eb As Single
 
-        ' The loop runs from accumtime up to accumtime + intervaltime, and the caller advances
-        ' accumtime only after both motors have run.
-        For jctr = time To intervaltime + accumtime Step beta
+        ' The loop counts the time within this tick, 0 up to intervaltime, so the 4e-5 step is
+        ' not lost in a large accumtime. The caller advances accumtime after both motors have run.
+        For jctr = 0 To intervaltime Step beta
             tau = thetacmd - aarmsim
             ' The integral is summed once per 4e-5 s step without scaling by time. It lives in a
             ' field, so it carries over between ticks and mode switches.
@@ -669,10 +668,9 @@ Public Class ArmTrajSim
         Kcmp = 2
 
         thetab = Ng * barmsim
-        Dim time As Single = accumtime
         Dim alpha, eb As Single
 
-        For jctr = time To intervaltime + accumtime Step beta
+        For jctr = 0 To intervaltime Step beta
             tau = thetacmd - barmsim
             thetasumb = thetasumb + tau
             eb = wb / Ng
