@@ -268,6 +268,7 @@ Public Class ArmTrajSim
         ' deltas are always per event.
         mousex = cPos.X
         mousey = cPos.Y
+        Pen1.Dispose()
 
     End Sub
 
@@ -358,6 +359,8 @@ Public Class ArmTrajSim
         txbxAngleb.Text = (RadtoDeg * barm).ToString("F3")
         txbxEndPosx.Text = x.ToString("F3")
         txbxEndPosy.Text = H.ToString("F3")
+        Pen2.Dispose()
+        Pen3.Dispose()
     End Sub
 
     Sub ScaleExample(ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -371,6 +374,8 @@ Public Class ArmTrajSim
         e.Graphics.DrawLine(Pen1, CInt(Me.Width / 2) - 8, 103, CInt(Me.Width / 2) - 8, Me.Width + 60)
         ' Larger horizontal line for position reference
         e.Graphics.DrawLine(Pen1, 10, CInt((Me.Width + 163) / 2), Me.Width - 30, CInt((Me.Width + 163) / 2))
+        Pen1.Dispose()
+        Pen5.Dispose()
 
     End Sub
 
