@@ -107,9 +107,8 @@ Public Class ArmTrajSim
     Private Sub ArmTrajectory_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDoubleClick
         Dim deltaangle As Single
         Dim phi As Single
-        Dim tempx As Single = x
 
-        phi = Math.Atan2(H, tempx)
+        phi = Math.Atan2(H, x)
         deltaangle = aarm - phi   ' changes in angle between joint angle and ang from x,y to elbow pos
         ' This gives aarm = 2*phi - aarm. Together with barm = -barm, it mirrors the arm about the
         ' line from the shoulder to the end effector. The elbow switches sides while the end
@@ -131,7 +130,6 @@ Public Class ArmTrajSim
         Dim newx As Single
         Dim newy As Single
         Dim cPos As New Point   'Mouse Postion Structure (screen)
-        Dim wPos As New Point    'World Position Structure (real)
         Dim Pen1 As New Pen(Color.Red, 1)
 
 
@@ -208,17 +206,15 @@ Public Class ArmTrajSim
             'to a function that converts it to World coordinates.  Angle resolution and calculation follows
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 Dim wPos1 As New realPoint
-                'Screen position gets assigned to a point, which is passed through ScrntoWrld
-                wPos.X = cPos.X
-                wPos.Y = cPos.Y
+                'Screen position is passed through ScrntoWrld
                 ' The world window is +/-5 in both axes, matching the arm drawing.
-                wPos1 = ScrntoWrld(-5, 5, 5, -5, wPos.X, wPos.Y)
+                wPos1 = ScrntoWrld(-5, 5, 5, -5, cPos.X, cPos.Y)
 
                 'The world coord function returns "World" coordinates that's assigned to the X,Y Screen
                 'locations.  The new world coordinate limit is checked, and if different than the previous
                 'instance, angle resolution and calculations follow
-                newx = CType(wPos1.X, Single)
-                newy = CType(wPos1.Y, Single)
+                newx = wPos1.X
+                newy = wPos1.Y
                 If ((Math.Sqrt((newy ^ 2) + (newx ^ 2))) < (Humerous + Radius) And (Math.Sqrt((newy ^ 2) + (newx ^ 2))) > (Radius - Humerous)) Then
                     x = newx
                     H = newy
@@ -234,8 +230,7 @@ Public Class ArmTrajSim
 
             'Determining Screen coordinates in Polar form
             oldhypo = Math.Sqrt(x ^ 2 + H ^ 2)
-            Dim tempx As Single = x
-            phi = Math.Atan2(H, tempx) ' Atan2 returns the angle of the point (x, h) in radians
+            phi = Math.Atan2(H, x) ' Atan2 returns the angle of the point (x, h) in radians
 
             ' The radius changes by 0.09 per event along the current angle phi.
             If e.Button = Windows.Forms.MouseButtons.Right Then     'Moves the arm radially in a linear manner
