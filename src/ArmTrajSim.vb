@@ -130,7 +130,6 @@ Public Class ArmTrajSim
         Dim newx As Single
         Dim newy As Single
         Dim cPos As New Point   'Mouse Postion Structure (screen)
-        Dim Pen1 As New Pen(Color.Red, 1)
 
 
         cPos = PointToClient(Cursor.Position) 'cPos is point in screen coordinates of the mouse
@@ -263,7 +262,6 @@ Public Class ArmTrajSim
         ' deltas are always per event.
         mousex = cPos.X
         mousey = cPos.Y
-        Pen1.Dispose()
 
     End Sub
 
@@ -333,8 +331,6 @@ Public Class ArmTrajSim
         End If
 
         txbxTrajMode.Text = (TrajMode)
-        Dim cPos As New Point   'Mouse Postion Structure (screen)
-        cPos = PointToClient(Cursor.Position) 'cPos is mouse relative to screen
 
 
 
@@ -571,8 +567,7 @@ Public Class ArmTrajSim
     ''' </summary>
     Private Sub HumerusServoAmp_Motor(ByRef thetacmd As Single)
 
-        Dim deltat, p1, beta, Ng, J, Kemf, Kt, L, Kamp, Km, Kcmp, tau, jctr, deltatheta, p0 As Single
-        Dim tsample As Single = 0.1
+        Dim deltat, p1, beta, Ng, J, Kemf, Kt, L, Kamp, Km, Kcmp, tau, jctr, p0 As Single
         Kamp = 2000
         deltat = 0.0000001
         ' The integration step is 2000*1e-7/5 = 4e-5 s. With the default 100 ms timer interval,
@@ -583,7 +578,6 @@ Public Class ArmTrajSim
         Km = 1.18
         Dim p2, ns As Single
         Dim Vs As Single = 50
-        deltatheta = 0
         Kt = 981
         L = 0.0044
         J = 8.6
@@ -650,8 +644,7 @@ Public Class ArmTrajSim
 
     Private Sub RadiusServoAmp_Motor(ByRef thetacmd As Single)
 
-        Dim deltat, p1, beta, Ng, J, Kemf, Kt, L, Kamp, Km, Kcmp, tau, jctr, deltatheta, p0 As Single
-        Dim tsample As Single = 0.1
+        Dim deltat, p1, beta, Ng, J, Kemf, Kt, L, Kamp, Km, Kcmp, tau, jctr, p0 As Single
         Kamp = 2000
         deltat = 0.0000001
         beta = Kamp * deltat / 5
@@ -660,7 +653,6 @@ Public Class ArmTrajSim
         Km = 1.18
         Dim p2, ns As Single
         Dim Vs As Single = 50
-        deltatheta = 0
         Kt = 981
         L = 0.0044
         J = 8.6
@@ -710,9 +702,6 @@ Public Class ArmTrajSim
 
     Private Sub tmrReadPos_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrReadPos.Tick
         Dim errordis, errordis2 As Single
-        Dim b As Boolean = True
-        Dim duetime As Double = 0
-        Dim delayuntil As TimeSpan = TimeSpan.FromSeconds(duetime)
 
         ' The timer is stopped while both motor models run, so the next interval is counted from
         ' the end of this tick.
