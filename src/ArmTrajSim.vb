@@ -60,9 +60,9 @@ Public Class ArmTrajSim
     Public RadtoDeg As Single = 45 / Math.Atan(1)
     Public CountstoDeg As Single = 0.072
     ''' <summary>
-    ''' This comes to 2*pi/5000 rad per count, consistent with 0.072 = 360/5000 degrees per count.
+    ''' This matches CountstoDeg: 0.072 = 360/5000 degrees per count.
     ''' </summary>
-    Public CountstoRad As Single = 8 * Math.Atan(1) / 4 / 1250
+    Public CountstoRad As Single = 2 * pi / 5000
     Public accumtime As Single = 0
     Public intervaltime As Single
     ''' <summary>
@@ -574,7 +574,7 @@ Public Class ArmTrajSim
         ' that is about 2500 steps per motor on each tick.
         beta = Kamp * deltat / 5
         Dim ea As Single = 12
-        Kemf = 0.312 / (8 * Math.Atan(1))
+        Kemf = 0.312 / (2 * pi)
         Km = 1.18
         Dim p2, ns As Single
         Dim Vs As Single = 50
@@ -649,7 +649,7 @@ Public Class ArmTrajSim
         deltat = 0.0000001
         beta = Kamp * deltat / 5
         Dim ea As Single = 12
-        Kemf = 0.312 / (8 * Math.Atan(1))
+        Kemf = 0.312 / (2 * pi)
         Km = 1.18
         Dim p2, ns As Single
         Dim Vs As Single = 50
