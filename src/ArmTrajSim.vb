@@ -158,23 +158,23 @@ Public Class ArmTrajSim
             If e.Button = Windows.Forms.MouseButtons.Right Then
                 ' Each mouse event moves the target a fixed 0.09 based only on the direction of
                 ' motion. Vertical mouse motion changes x here.
-                Deltay = CartRes * Math.Sign(cPos.Y - mousey) ' Sets magintude of movement along the y-axis
-                newy = x + Deltay ' x position
+                Deltax = CartRes * Math.Sign(cPos.Y - mousey) ' Sets magintude of movement along the x-axis
+                newx = x + Deltax ' x position
                 ' The candidate point is tested before it is committed, so the target stays inside
                 ' the ring 0.5 < r < 4.0 set by the two segment lengths.
-                If ((Math.Sqrt((H ^ 2) + (newy ^ 2))) < (Humerous + Radius) And (Math.Sqrt((H ^ 2) + (newy ^ 2))) > (Radius - Humerous)) Then
+                If ((Math.Sqrt((H ^ 2) + (newx ^ 2))) < (Humerous + Radius) And (Math.Sqrt((H ^ 2) + (newx ^ 2))) > (Radius - Humerous)) Then
                     ' check Reachable area
-                    x += Deltay 'Sets new position of the x-axis to simulatneously move the axis
+                    x += Deltax 'Sets new position of the x-axis to simulatneously move the axis
                     AngleResolver() 'Calls angle resolver to calculate corresponding joint angles
                     Me.Invalidate() 'Forces the form to be redrawn/updated with the new 
                 End If
             ElseIf e.Button = Windows.Forms.MouseButtons.Left Then
                 ' Horizontal mouse motion changes H here; moving right increases H by 0.09.
-                Deltax = -CartRes * Math.Sign(cPos.X - mousex) 'Sets magitude of movement
-                newx = H - Deltax
-                If ((Math.Sqrt((newx ^ 2) + (x ^ 2))) < (Humerous + Radius) And Math.Sqrt(newx ^ 2 + x ^ 2) > (Radius - Humerous)) Then
+                Deltay = -CartRes * Math.Sign(cPos.X - mousex) 'Sets magitude of movement
+                newy = H - Deltay
+                If ((Math.Sqrt((newy ^ 2) + (x ^ 2))) < (Humerous + Radius) And Math.Sqrt(newy ^ 2 + x ^ 2) > (Radius - Humerous)) Then
                     ' check Reachable area
-                    H -= Deltax
+                    H -= Deltay
                     AngleResolver()
 
                     Me.Invalidate()
@@ -184,14 +184,14 @@ Public Class ArmTrajSim
 
         If TrajMode = "DualAxis" Then   'Difft to dual axis works for all motors at a time (Humerus and radius)
             If e.Button = Windows.Forms.MouseButtons.Left Then
-                Deltay = CartRes * Math.Sign(cPos.X - mousex)
-                Deltax = CartRes * Math.Sign(cPos.Y - mousey)
-                newy = x + Deltay
-                newx = H - Deltax
+                Deltax = CartRes * Math.Sign(cPos.X - mousex)
+                Deltay = CartRes * Math.Sign(cPos.Y - mousey)
+                newx = x + Deltax
+                newy = H - Deltay
                 'resolving angle for both the radius and humerus simultaneously
-                If ((Math.Sqrt((newx ^ 2) + (newy ^ 2))) < (Humerous + Radius) And (Math.Sqrt((newx ^ 2) + (newy ^ 2))) > (Radius - Humerous)) Then
-                    x += Deltay
-                    H -= Deltax
+                If ((Math.Sqrt((newy ^ 2) + (newx ^ 2))) < (Humerous + Radius) And (Math.Sqrt((newy ^ 2) + (newx ^ 2))) > (Radius - Humerous)) Then
+                    x += Deltax
+                    H -= Deltay
                     AngleResolver()
                     Me.Invalidate()
                 End If
