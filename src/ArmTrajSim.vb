@@ -567,7 +567,7 @@ Public Class ArmTrajSim
     ''' </summary>
     Private Sub HumerusServoAmp_Motor(ByRef thetacmd As Single)
 
-        Dim deltat, p1, beta, Ng, J, Kemf, Kt, L, Kamp, Km, Kcmp, tau, jctr, p0 As Single
+        Dim deltat, p1, beta, Ng, J, Kemf, Kt, L, Kamp, Km, Kcmp, thetaerr, jctr, torque As Single
         Kamp = 2000
         deltat = 0.0000001
         ' The integration step is 2000*1e-7/5 = 4e-5 s. With the default 100 ms timer interval,
@@ -592,15 +592,15 @@ Public Class ArmTrajSim
         ' The loop counts the time within this tick, 0 up to intervaltime, so the 4e-5 step is
         ' not lost in a large accumtime. The caller advances accumtime after both motors have run.
         For jctr = 0 To intervaltime Step beta
-            tau = thetacmd - aarmsim
+            thetaerr = thetacmd - aarmsim
             ' The integral is summed once per 4e-5 s step without scaling by time. It lives in a
             ' field, so it carries over between ticks and mode switches.
-            thetasuma = thetasuma + tau
+            thetasuma = thetasuma + thetaerr
             eb = wa / Ng
 
             ' The derivative term acts on measured arm speed, not on the change in error, so it
             ' brakes motion without kicking when the command jumps.
-            ns = Kproa * tau + Kinta * thetasuma - Kdrva * eb
+            ns = Kproa * thetaerr + Kinta * thetasuma - Kdrva * eb
             If Math.Abs(ns) > ea Then
                 ns = ea * Math.Sign(ns)
             End If
@@ -632,8 +632,8 @@ Public Class ArmTrajSim
             ' and back-emf, divided by inductance, with explicit Euler steps.
             p1 = (vpwma - curra * Km - vemfa) / L
             curra = curra + p1 * beta
-            p0 = Kt * curra
-            alpha = p0 / J
+            torque = Kt * curra
+            alpha = torque / J
             wa = wa + alpha * beta
             vemfa = Kemf * wa
             thetaa = thetaa + wa * beta
@@ -644,7 +644,7 @@ Public Class ArmTrajSim
 
     Private Sub RadiusServoAmp_Motor(ByRef thetacmd As Single)
 
-        Dim deltat, p1, beta, Ng, J, Kemf, Kt, L, Kamp, Km, Kcmp, tau, jctr, p0 As Single
+        Dim deltat, p1, beta, Ng, J, Kemf, Kt, L, Kamp, Km, Kcmp, thetaerr, jctr, torque As Single
         Kamp = 2000
         deltat = 0.0000001
         beta = Kamp * deltat / 5
@@ -663,11 +663,11 @@ Public Class ArmTrajSim
         Dim alpha, eb As Single
 
         For jctr = 0 To intervaltime Step beta
-            tau = thetacmd - barmsim
-            thetasumb = thetasumb + tau
+            thetaerr = thetacmd - barmsim
+            thetasumb = thetasumb + thetaerr
             eb = wb / Ng
 
-            ns = Kprob * tau + Kintb * thetasumb - Kdrvb * eb
+            ns = Kprob * thetaerr + Kintb * thetasumb - Kdrvb * eb
             If Math.Abs(ns) > ea Then
                 ns = ea * Math.Sign(ns)
             End If
@@ -690,8 +690,8 @@ Public Class ArmTrajSim
 
             p1 = (vpwmb - currb * Km - vemfb) / L
             currb = currb + p1 * beta
-            p0 = Kt * currb
-            alpha = p0 / J
+            torque = Kt * currb
+            alpha = torque / J
             wb = wb + alpha * beta
             vemfb = Kemf * wb
             thetab = thetab + wb * beta
