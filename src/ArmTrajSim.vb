@@ -356,7 +356,6 @@ Public Class ArmTrajSim
 
     Sub ScaleExample(ByVal e As System.Windows.Forms.PaintEventArgs)
         Dim Pen1 As New Pen(Color.Blue, 1)
-        Dim Pen5 As New Pen(Color.Red, 1)
         'Draws a blue point that represests the shoulder
         e.Graphics.DrawRectangle(Pen1, CInt((Me.Width / 2) - 8) - 2, CInt((Me.Width + 163) / 2) - 2, 4, 4)
         'Draws blue circle representing reachable range of the arm
@@ -366,7 +365,6 @@ Public Class ArmTrajSim
         ' Larger horizontal line for position reference
         e.Graphics.DrawLine(Pen1, 10, CInt((Me.Width + 163) / 2), Me.Width - 30, CInt((Me.Width + 163) / 2))
         Pen1.Dispose()
-        Pen5.Dispose()
 
     End Sub
 
